@@ -1,0 +1,4 @@
+CREATE TABLE IF NOT EXISTS SiteSettings (
+    Sitename NVARCHAR(100),
+    Modem_PhoneNum NVARCHAR(100)
+);
