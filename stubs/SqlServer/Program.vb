@@ -18,7 +18,12 @@ Module Program
         listener.Start()
         Do
             Dim client As TcpClient = listener.AcceptTcpClient()
-            Call New Threading.Thread(Sub() Serve(client)).Start()
+            Call New Threading.Thread(Sub()
+                                          Try
+                                              Serve(client)
+                                          Catch ex As IOException ' the client went away mid-message
+                                          End Try
+                                      End Sub).Start()
         Loop
     End Sub
 

@@ -1,5 +1,5 @@
 ' Stand-in for the vendor's Web Forms menu (not served by any registry): only the members that the
-' master page calls. Items render as nested lists of links; selecting one posts back to the menu,
+' master page calls. Items render as nested lists of links to their pages; a click posts back to the menu,
 ' which raises ItemCommand and ItemSelect and then goes to the item's page, if it still has one.
 Namespace Syncfusion.Web.UI.WebControls.Tools.MenuControl
 
