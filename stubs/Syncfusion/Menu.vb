@@ -91,11 +91,6 @@ Namespace Syncfusion.Web.UI.WebControls.Tools
             Items = savedState
         End Sub
 
-        Protected Overrides Sub OnPreRender(ByVal e As EventArgs)
-            MyBase.OnPreRender(e)
-            Page.ClientScript.GetPostBackEventReference(Me, "")
-        End Sub
-
         Protected Overrides Sub RenderContents(ByVal writer As HtmlTextWriter)
             RenderItems(writer, Items, "")
         End Sub
