@@ -23,12 +23,12 @@ Partial Public Class MasterPage
         Dim qry As String = "SELECT Sitename,Modem_PhoneNum from SiteSettings"
 
         Try
-            ' Everything below shares one Try. A request with no Accept-Language header, or a
-            ' culture name that CultureInfo rejects, skips the site name and menu build and only
-            ' logs the error.
-            Dim UserLanguage As String = Request.UserLanguages(0)
+            ' Everything below shares one Try. A culture name that CultureInfo rejects skips the
+            ' site name and menu build and only logs the error.
+            Dim UserLanguage As String = If(Request.UserLanguages Is Nothing, "", Request.UserLanguages(0).Split(";"c)(0))
             ' Only the current request thread is affected, so number and date formatting on this
-            ' request follow the browser's first language.
+            ' request follow the browser's first language, without its quality suffix, or the
+            ' invariant culture when the request names no language.
             System.Threading.Thread.CurrentThread.CurrentCulture = New Global.System.Globalization.CultureInfo(UserLanguage)
 
 

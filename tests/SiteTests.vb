@@ -63,17 +63,11 @@ Public Class SiteTests
     End Function
 
     <Fact>
-    Public Sub Start_RendersTheMasterPageAndLogsAPageLoadError()
+    Public Sub Start_RendersTheMasterPage()
         SetRows()
         Dim html As String = GetPage()
         Assert.Equal({"0|#|Readings", "1|#|Status", "2|#|Graph", "3|#|Table", "4|#|Alarm History", "5|#|About"}, Links(html))
         Assert.Contains("<div id=""ctl00_Window1"" style=""display:none;"">", html)
-
-        Dim before As Integer = LogLines().Length
-        Assert.Contains("ctl00_Menu1", GetPage(Nothing))
-        Dim added As String() = LogLines().Skip(before).ToArray()
-        Assert.Single(added)
-        Assert.Contains(";WGRWebApp;Masterpage.master.vb;Page_Load() Error;", added(0))
     End Sub
 
     <Fact>
@@ -96,10 +90,14 @@ Public Class SiteTests
     End Sub
 
     <Fact>
-    Public Sub DeviceMenus_OneTypeLinksEachParentStraightToItsPage()
+    Public Sub DeviceMenus_OneTypeLinksEachParentStraightToItsPageWhateverTheLanguageHeader()
         SetRows({"Plant 7", "WSTM;"})
-        Assert.Equal({"0|/Default_ST.aspx|Readings", "1|/NodeStatus.aspx|Status", "2|/Graph_ST.aspx|Graph",
-                      "3|/Table_ST.aspx|Table", "4|/AlarmHistory_ST.aspx|Alarm History", "5|#|About"}, Links(GetPage()))
+        Dim before As Integer = LogLines().Length
+        For Each language As String In {"en-US", Nothing, "de-DE;q=0.9,en;q=0.8"}
+            Assert.Equal({"0|/Default_ST.aspx|Readings", "1|/NodeStatus.aspx|Status", "2|/Graph_ST.aspx|Graph",
+                          "3|/Table_ST.aspx|Table", "4|/AlarmHistory_ST.aspx|Alarm History", "5|#|About"}, Links(GetPage(language)))
+        Next
+        Assert.Equal(before, LogLines().Length)
     End Sub
 
     <Fact>
@@ -109,7 +107,7 @@ Public Class SiteTests
         Dim html As String = GetPage()
         Assert.All(Links(html), Sub(link) Assert.Contains("|#|", link))
         Assert.Contains("<span id=""ctl00_Label1"">WGR Web Application</span>", html)
-        Assert.Contains("Page_Load() Error;", Assert.Single(LogLines().Skip(before)))
+        Assert.Contains(";WGRWebApp;Masterpage.master.vb;Page_Load() Error;", Assert.Single(LogLines().Skip(before)))
     End Sub
 
     <Fact>
